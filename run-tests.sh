@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# Builds the three parts, the stand-ins and the tests, starts what the tests need
+# (Xvfb, PostgreSQL, the SQL Server and licence stand-ins) and runs every test under Mono.
+set -uo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+export DISPLAY="${DISPLAY:-:99}"
+if [ ! -e "/tmp/.X11-unix/X${DISPLAY#:}" ]; then
+  Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/tmp/xvfb.log 2>&1 &
+  sleep 2
+fi
+bash stubs/start-services.sh || exit 1
+dotnet build MindMetriks.sln || exit 1
+dotnet test MindMetriks.sln --no-build 2>&1 | tee /tmp/mindmetriks-tests.log
+status=${PIPESTATUS[0]}
+# One closing line for all the test projects: "N passed, N failed".
+grep -Eo '(Passed|Failed): +[0-9]+' /tmp/mindmetriks-tests.log | awk '
+  /^Passed/ {p += $2} /^Failed/ {f += $2}
+  END {printf "%d passed, %d failed\n", p, f; exit (f > 0 || p == 0)}' || status=1
+exit $status
