@@ -257,6 +257,7 @@ Partial Public Class Window1
             dbMeditacion1.Dispatcher.Invoke(New updateMeditacion1(AddressOf ActualizaMeditacion1), MeditacionSend)
             Dim AttentionSend As Integer = Convert.ToInt32(e.ThinkGearState.Attention)
             dbAtencion1.Dispatcher.Invoke(New updateAtencion1(AddressOf ActualizaAtencion1), AttentionSend)
+            PbConectado1.Dispatcher.Invoke(New updatePb1(AddressOf ActualizaPb1), Convert.ToInt32(e.ThinkGearState.PoorSignal))
 
 
             If bolRec = True And bolConectado1 = True Then

@@ -242,8 +242,7 @@ Public Class clsDAL
     End Function
 
     ''' <summary>
-    ''' Lines are joined with nothing between them, so the end of one line runs into the start of
-    ''' the next.
+    ''' The file's text, each line ended by a line break.
     ''' </summary>
     Public Function LeerArchivo(ByVal file As String) As String
         Dim fileReader As FileStream
@@ -253,7 +252,7 @@ Public Class clsDAL
         reader.BaseStream.Seek(0, SeekOrigin.Begin)
         LeerArchivo = ""
         While reader.Peek() > -1
-            LeerArchivo = LeerArchivo & reader.ReadLine()
+            LeerArchivo = LeerArchivo & reader.ReadLine() & vbCrLf
         End While
 
         ' Closing the reader also closes the underlying FileStream.

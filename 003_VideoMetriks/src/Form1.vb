@@ -371,9 +371,8 @@ Public Class Form1
         Dim fecha2 As String
         fecha2 = Now.ToString("MM\dd\yy\hh\mm\ss").Replace("/", "")
 
-        ' Keeps the first three characters of the system directory, the drive root. For example,
-        ' C:\Windows\system32 gives C:\.
-        letra = System.Environment.SystemDirectory.Remove(3)
+        ' The root of the system drive, for example C:\.
+        letra = Environ("SystemDrive") & "\"
         direc = letra + "DordaTro\audio"
         If Not System.IO.Directory.Exists(direc) Then
             System.IO.Directory.CreateDirectory(direc)
@@ -586,7 +585,7 @@ Public Class Form1
         Dim fecha2 As String
         fecha2 = fecha.ToString("MM\dd\yy\hh\mm\ss").Replace("/", "")
 
-        letra = System.Environment.SystemDirectory.Remove(3)
+        letra = Environ("SystemDrive") & "\"
         direc = letra + "DordaTro\WebCamVideo"
         If (Not System.IO.Directory.Exists(direc)) Then
             System.IO.Directory.CreateDirectory(direc)

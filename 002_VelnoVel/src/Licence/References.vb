@@ -250,6 +250,18 @@ Namespace Licence
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
+    Public Delegate Sub LicenceRegisterCompletedEventHandler(ByVal sender As Object, ByVal e As LicenceRegisterCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
+    Public Delegate Sub LicenceValidatorCompletedEventHandler(ByVal sender As Object, ByVal e As LicenceValidatorCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
+    Public Delegate Sub LiberateLicenceCompletedEventHandler(ByVal sender As Object, ByVal e As LiberateLicenceCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1")>  _
+    Public Delegate Sub GetTtrialLicenceCompletedEventHandler(ByVal sender As Object, ByVal e As GetTtrialLicenceCompletedEventArgs)
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.1"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
