@@ -23,7 +23,7 @@ fi
 standin=stubs/SqlServerStandIn
 if ! (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; then
   dll=$standin/bin/Debug/net10.0/SqlServerStandIn.dll
-  if [ ! -f "$dll" ] || [ -n "$(find $standin -name '*.vb*' -newer "$dll")" ]; then
+  if [ ! -f "$dll" ] || [ -n "$(find $standin -maxdepth 1 -name '*.vb*' -newer "$dll")" ]; then
     dotnet build "$standin/SqlServerStandIn.vbproj" -v q -nologo >/tmp/sqlserver-standin-build.log 2>&1 ||
       { cat /tmp/sqlserver-standin-build.log; exit 1; }
   fi

@@ -1,24 +1,17 @@
 ' The T-SQL that the project sends and PostgreSQL does not take, rewritten; parameters bound as
 ' quoted literals.
 Public Module TSql
-    ''' <summary>A decimal parameter's digits.</summary>
-    Public Class Numeric
-        Public Text As String
-    End Class
-
     Private Const Options As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
     Public ReadOnly Restore As New Regex("RESTORE\s+DATABASE\s+\[((?:[^\]]|\]\])*)\]\s+FROM\s+DISK\s*=\s*N?'((?:[^']|'')*)'", Options)
     Private ReadOnly NowToSecond As New Regex("convert\s*\(\s*datetime\s*,\s*\(\s*convert\s*\(\s*varchar\s*,\s*getdate\s*\(\s*\)\s*,\s*120\s*\)\s*\+\s*'\.000'\s*\)\s*\)", Options)
     Private ReadOnly Identity As New Regex("@@IDENTITY|SCOPE_IDENTITY\s*\(\s*\)", Options)
-    Private ReadOnly SetOption As New Regex("\bSET\s+(NOCOUNT|NO_BROWSETABLE|FMTONLY)\s+(ON|OFF)\s*;?", Options)
     Private ReadOnly Top As New Regex("\bselect\s+top\s*\(?\s*(\d+)\s*\)?", Options)
     Private ReadOnly Exec As New Regex("^\s*exec(?:ute)?\s+([\w.\[\]""]+)(.*?)[\s;]*$", Options)
-    Private ReadOnly NamedArgument As New Regex("^\s*@(\w+)\s*=\s*(.*?)(\s+OUT(PUT)?)?\s*$", Options)
+    Private ReadOnly NamedArgument As New Regex("^\s*@(\w+)\s*=\s*(.*?)\s*$", Options)
 
     Public Function Rewrite(sql As String, isFunction As Func(Of String, Boolean)) As String
         sql = NowToSecond.Replace(sql, "date_trunc('second', localtimestamp)")
         sql = Identity.Replace(sql, "lastval()")
-        sql = SetOption.Replace(sql, "")
         Dim topMatch As Match = Top.Match(sql)
         If topMatch.Success Then
             sql = Top.Replace(sql, "select ", 1).TrimEnd(" "c, ";"c, vbCr, vbLf, vbTab) & " limit " & topMatch.Groups(1).Value
@@ -120,12 +113,9 @@ Public Module TSql
         Dim text As String
         Select Case True
             Case value Is Nothing OrElse TypeOf value Is DBNull : Return "NULL"
-            Case TypeOf value Is Numeric : text = DirectCast(value, Numeric).Text
             Case TypeOf value Is Double : text = CDbl(value).ToString("R", invariant)
             Case TypeOf value Is Boolean : text = If(CBool(value), "1", "0")
             Case TypeOf value Is Date : text = CDate(value).ToString("yyyy-MM-dd HH:mm:ss.fffffff", invariant)
-            Case TypeOf value Is DateTimeOffset : text = DirectCast(value, DateTimeOffset).ToString("yyyy-MM-dd HH:mm:ss.fffffffzzz", invariant)
-            Case TypeOf value Is Byte() : text = "\x" & Convert.ToHexString(DirectCast(value, Byte()))
             Case Else : text = Convert.ToString(value, invariant)
         End Select
         Return "'" & text.Replace("'", "''") & "'"

@@ -1,7 +1,5 @@
 ' One client connection of the SQL Server stand-in: reads TDS messages, runs them on its own
 ' PostgreSQL connection and writes the answers back as TDS tokens.
-Imports System.Numerics
-
 Public Class TdsSession
     Private ReadOnly client As TcpClient
     Private ReadOnly stream As NetworkStream
@@ -55,8 +53,9 @@ Public Class TdsSession
                 End Select
                 Send(out)
             Loop
-        Catch ex As IOException
-        Catch ex As SocketException
+        Catch ex As Exception
+            ' A request this stand-in can't read ends its connection; the client sees a transport error.
+            If Not TypeOf ex Is IOException Then Console.WriteLine(ex.GetType().Name & ": " & ex.Message)
         Finally
             If pg IsNot Nothing Then pg.Dispose()
             client.Close()
@@ -293,10 +292,8 @@ Public Class TdsSession
             Dim t As Type = reader.GetFieldType(i)
             out.Write(New Byte() {0, 0, 0, 0, 9, 0})
             Select Case Type.GetTypeCode(t)
-                Case TypeCode.Int16 : out.Write(New Byte() {&H26, 2})
                 Case TypeCode.Int32 : out.Write(New Byte() {&H26, 4})
                 Case TypeCode.Int64 : out.Write(New Byte() {&H26, 8})
-                Case TypeCode.Single : out.Write(New Byte() {&H6D, 4})
                 Case TypeCode.Double, TypeCode.Decimal : out.Write(New Byte() {&H6D, 8})
                 Case TypeCode.Boolean : out.Write(New Byte() {&H68, 1})
                 Case TypeCode.DateTime : out.Write(New Byte() {&H6F, 8})
@@ -315,10 +312,8 @@ Public Class TdsSession
                 Dim v As Object = reader.GetValue(i)
                 Dim isNull As Boolean = v Is Nothing OrElse TypeOf v Is DBNull
                 Select Case Type.GetTypeCode(kinds(i))
-                    Case TypeCode.Int16 : WriteFixed(out, isNull, Function() BitConverter.GetBytes(CShort(v)))
                     Case TypeCode.Int32 : WriteFixed(out, isNull, Function() BitConverter.GetBytes(CInt(v)))
                     Case TypeCode.Int64 : WriteFixed(out, isNull, Function() BitConverter.GetBytes(CLng(v)))
-                    Case TypeCode.Single : WriteFixed(out, isNull, Function() BitConverter.GetBytes(CSng(v)))
                     Case TypeCode.Double, TypeCode.Decimal : WriteFixed(out, isNull, Function() BitConverter.GetBytes(CDbl(v)))
                     Case TypeCode.Boolean : WriteFixed(out, isNull, Function() New Byte() {If(CBool(v), 1, 0)})
                     Case TypeCode.DateTime : WriteFixed(out, isNull, Function() DateTimeBytes(CDate(v)))
@@ -431,100 +426,51 @@ Public Class TdsReader
         Return Encoding.Unicode.GetString(Bytes(count * 2))
     End Function
 
-    ' TYPE_INFO, then the value; Nothing for NULL.
+    ' TYPE_INFO, then the value; Nothing for NULL. The types SqlClient sends for the project's
+    ' parameters: int, bit, float, datetime, nvarchar (up to max) and, for a long statement, ntext.
     Public Function Value() As Object
         Dim type As Integer = Byte1()
         Select Case type
-            Case &H30, &H32, &H34, &H38, &H7F, &H3B, &H3E, &H3D
-                ' Fixed-length types: tinyint, bit, smallint, int, bigint, real, float, datetime.
-                Dim size As Integer = If(type = &H30 OrElse type = &H32, 1, If(type = &H34, 2, If(type = &H38 OrElse type = &H3B, 4, 8)))
-                Return FixedValue(type, Bytes(size))
-            Case &H26, &H68, &H6D, &H6F, &H24
+            Case &H26, &H68, &H6D, &H6F
                 Byte1()
-                Dim length As Integer = Byte1()
-                If length = 0 Then Return Nothing
-                Return FixedValue(type, Bytes(length))
-            Case &H6A, &H6C
-                Byte1()
-                Byte1()
-                Dim scale As Integer = Byte1()
-                Dim length As Integer = Byte1()
-                If length = 0 Then Return Nothing
-                Dim sign As Integer = Byte1()
-                Dim digits As String = New BigInteger(Bytes(length - 1).Concat(New Byte() {0}).ToArray()).ToString().PadLeft(scale + 1, "0"c)
-                Return New TSql.Numeric With {.Text = If(sign = 0, "-", "") & digits.Insert(digits.Length - scale, If(scale > 0, ".", ""))}
-            Case &H28, &H29, &H2A, &H2B
-                Dim scale As Integer = If(type = &H28, 0, Byte1())
                 Dim length As Integer = Byte1()
                 If length = 0 Then Return Nothing
                 Dim b As Byte() = Bytes(length)
-                Dim timeLength As Integer = If(type = &H28, 0, If(scale <= 2, 3, If(scale <= 4, 4, 5)))
-                Dim t As Long = 0
-                For i As Integer = timeLength - 1 To 0 Step -1
-                    t = t * 256 + b(i)
-                Next
-                Dim days As Integer = b(timeLength) + b(timeLength + 1) * 256 + b(timeLength + 2) * 65536
-                Dim d As Date = New Date(1, 1, 1).AddDays(days).AddTicks(t * CLng(10 ^ (7 - scale)))
-                If type = &H29 Then Return d.TimeOfDay
-                If type = &H2B Then Return New DateTimeOffset(d, TimeSpan.Zero).ToOffset(TimeSpan.FromMinutes(BitConverter.ToInt16(b, timeLength + 3)))
-                Return d
-            Case &HA7, &HAF, &HE7, &HEF, &HA5, &HAD
+                Select Case type
+                    Case &H68 : Return b(0) <> 0
+                    Case &H6D : Return If(length = 4, CDbl(BitConverter.ToSingle(b, 0)), BitConverter.ToDouble(b, 0))
+                    Case &H6F
+                        ' Days since 1900 and three-hundredths of a second, shown to the millisecond as SQL Server does.
+                        Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) * 10 / 3.0))
+                    Case Else : Return If(length = 8, BitConverter.ToInt64(b, 0), If(length = 4, BitConverter.ToInt32(b, 0), If(length = 2, BitConverter.ToInt16(b, 0), b(0))))
+                End Select
+            Case &HE7, &HEF
                 Dim max As Integer = UInt16()
-                Dim isText As Boolean = type <> &HA5 AndAlso type <> &HAD
-                If isText Then Bytes(5)
-                Dim b As Byte()
-                If max = &HFFFF Then
-                    ' PLP: total length, then chunks until one of length 0.
-                    If BitConverter.ToUInt64(data, Pos) = ULong.MaxValue Then Pos += 8 : Return Nothing
-                    Pos += 8
-                    Dim ms As New MemoryStream
-                    Do
-                        Dim chunk As Integer = BitConverter.ToInt32(data, Pos)
-                        Pos += 4
-                        If chunk = 0 Then Exit Do
-                        ms.Write(Bytes(chunk))
-                    Loop
-                    b = ms.ToArray()
-                Else
+                Bytes(5)
+                If max <> &HFFFF Then
                     Dim length As Integer = UInt16()
                     If length = &HFFFF Then Return Nothing
-                    b = Bytes(length)
+                    Return Chars(length \ 2)
                 End If
-                Return TextValue(type, b)
-            Case &H23, &H63, &H22
-                ' text, ntext, image: a four-byte length.
+                ' PLP: the total length, then chunks until one of length 0.
+                If BitConverter.ToUInt64(data, Pos) = ULong.MaxValue Then Pos += 8 : Return Nothing
+                Pos += 8
+                Dim text As New StringBuilder
+                Do
+                    Dim chunk As Integer = BitConverter.ToInt32(data, Pos)
+                    Pos += 4
+                    If chunk = 0 Then Return text.ToString()
+                    text.Append(Chars(chunk \ 2))
+                Loop
+            Case &H63
                 Pos += 4
-                If type <> &H22 Then Bytes(5)
-                Dim length As Integer = BitConverter.ToInt32(data, Pos)
+                Bytes(5)
+                Dim size As Integer = BitConverter.ToInt32(data, Pos)
                 Pos += 4
-                If length = -1 Then Return Nothing
-                Return TextValue(type, Bytes(length))
+                If size = -1 Then Return Nothing
+                Return Chars(size \ 2)
             Case Else
                 Throw New NotSupportedException("Unsupported parameter type " & type)
-        End Select
-    End Function
-
-    Private Shared Function TextValue(type As Integer, b As Byte()) As Object
-        If type = &HA5 OrElse type = &HAD OrElse type = &H22 Then Return b
-        If type = &HE7 OrElse type = &HEF OrElse type = &H63 Then Return Encoding.Unicode.GetString(b)
-        Return Encoding.Latin1.GetString(b)
-    End Function
-
-    Private Shared Function FixedValue(type As Integer, b As Byte()) As Object
-        Select Case type
-            Case &H68, &H32 : Return b(0) <> 0
-            Case &H24 : Return New Guid(b)
-            Case &H6D, &H3B, &H3E : Return If(b.Length = 4, CDbl(BitConverter.ToSingle(b, 0)), BitConverter.ToDouble(b, 0))
-            Case &H6F, &H3D
-                If b.Length = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
-                Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddTicks(CLng(Math.Round(BitConverter.ToUInt32(b, 4) * TimeSpan.TicksPerSecond / 300.0)))
-            Case Else
-                Select Case b.Length
-                    Case 1 : Return CLng(b(0))
-                    Case 2 : Return CLng(BitConverter.ToInt16(b, 0))
-                    Case 4 : Return CLng(BitConverter.ToInt32(b, 0))
-                    Case Else : Return BitConverter.ToInt64(b, 0)
-                End Select
         End Select
     End Function
 End Class

@@ -51,6 +51,11 @@ Public Class Form1Tests
             Assert.False(f.ChartAlpha.Series("Sec").IsVisibleInLegend)
             Assert.Equal(100.0, f.ChartBeta.ChartAreas("ChartArea1").AxisY.Maximum)
             Assert.True(f.ComboProyect.FindStringExact(Study.Name) >= 0)
+            ' The first project's lists at the start are those that choosing it again gives.
+            Dim atStart As String = f.ComboVideo.Text & "|" & f.ComboName.Items.Count
+            f.ComboProyect.SelectedIndex = -1
+            f.ComboProyect.SelectedIndex = 0
+            Assert.Equal(f.ComboVideo.Text & "|" & f.ComboName.Items.Count, atStart)
         End Using
     End Sub
 

@@ -30,6 +30,7 @@ Public Class ClsDalTests
             cn.Open()
             Dim cm As New SqlCommand(sql, cn)
             cm.Parameters.AddWithValue("@id", clsDAL.Usuario.ID)
+            cm.Parameters.AddWithValue("@project", clsDAL.Proyecto.Nombre)
             Using reader As SqlDataReader = cm.ExecuteReader()
                 While reader.Read()
                     Dim values(reader.FieldCount - 1) As Object
@@ -86,12 +87,11 @@ Public Class ClsDalTests
         cls.fncInsTest(Now, "Delta", 1, Nothing, Nothing, Nothing, Nothing)
         clsDAL.Usuario.ID = other
         cls.fncInsTest(Now, "Delta", 2, Nothing, Nothing, Nothing, Nothing)
-        Dim project As String = "IdProyecto = '" & clsDAL.Proyecto.Nombre & "'"
 
         Assert.True(cls.fncDelProyectoUsuario(clsDAL.Proyecto.Nombre, other))
-        Assert.Equal({"1"}, Query("select Dato from TB_EEG where " & project))
+        Assert.Equal({"1"}, Query("select Dato from TB_EEG where IdProyecto = @project"))
         Assert.True(cls.fncDelProyecto(clsDAL.Proyecto.Nombre))
-        Assert.Empty(Query("select Dato from TB_EEG where " & project))
+        Assert.Empty(Query("select Dato from TB_EEG where IdProyecto = @project"))
     End Sub
 
     <Fact>
