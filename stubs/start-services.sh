@@ -33,3 +33,13 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; then
 fi
 
 # ---- The lead adds the start of 002's licence stand-in below. ----
+# 002's licence stand-in (port in its App.config): a SOAP endpoint that refuses every licence.
+if ! (exec 3<>/dev/tcp/127.0.0.1/8088) 2>/dev/null; then
+  licence=stubs/LicenceService/bin/Debug/net48/LicenceService.exe
+  if [ ! -f "$licence" ]; then
+    dotnet build stubs/LicenceService/LicenceService.vbproj -v q -nologo >/tmp/licence-service-build.log 2>&1 ||
+      { cat /tmp/licence-service-build.log; exit 1; }
+  fi
+  setsid nohup mono "$licence" >/tmp/licence-service.log 2>&1 < /dev/null &
+  for _ in $(seq 30); do (exec 3<>/dev/tcp/127.0.0.1/8088) 2>/dev/null && break; sleep 0.5; done
+fi
