@@ -9,9 +9,10 @@ if [ ! -e "/tmp/.X11-unix/X${DISPLAY#:}" ]; then
   Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/tmp/xvfb.log 2>&1 &
   sleep 2
 fi
-bash stubs/start-services.sh || exit 1
 dotnet build MindMetriks.sln || exit 1
-dotnet test MindMetriks.sln --no-build 2>&1 | tee /tmp/mindmetriks-tests.log
+bash stubs/start-services.sh || exit 1
+# One test project at a time: some tests stage and clear rows that others read.
+dotnet test MindMetriks.sln --no-build -m:1 2>&1 | tee /tmp/mindmetriks-tests.log
 status=${PIPESTATUS[0]}
 # One closing line for all the test projects: "N passed, N failed".
 grep -Eo '(Passed|Failed): +[0-9]+' /tmp/mindmetriks-tests.log | awk '
