@@ -50,6 +50,7 @@ Public Class form1
         ChartGamma.Series("Gamma1").Points.Clear()
         ChartGamma.Series("Gamma2").Points.Clear()
         ChartThetaDelta.Series("Theta").Points.Clear()
+        ChartThetaDelta.Series("Delta").Points.Clear()
 
         Conec = New SqlConnection("Database=" + BaseDatos + ";Data Source=" + servidor + ";User Id=" + Usuario + ";Password=" + pass)
 
@@ -288,8 +289,8 @@ Public Class form1
             Dim sdr = New SqlDataAdapter(cmd)
             Dim ds = New DataSet
             sdr.Fill(ds)
-            ComboBox.DataSource = ds.Tables(0)
             ComboBox.DisplayMember = ds.Tables(0).Columns(0).Caption.ToString()
+            ComboBox.DataSource = ds.Tables(0)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "error", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -3,7 +3,6 @@ Imports AnalyticsMetriks
 
 ''' <summary>
 ''' The jobs of form1, started as My.Application starts it, against the study in StudyProject.
-''' No test takes a path that shows a message box: it would wait for a click.
 ''' </summary>
 Public Class Form1Tests
     Implements IClassFixture(Of StudyProject)
@@ -14,9 +13,20 @@ Public Class Form1Tests
         Me.Study = study
     End Sub
 
-    Private Function OpenStudy() As form1
+    ' A message box waits for a click: the watchdog closes any that opens, so a broken job fails its test.
+    Private Shared Function Open() As form1
         Dim f As New form1
+        Dim watchdog As New Timer With {.Interval = 1000, .Enabled = True}
+        AddHandler watchdog.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(w) w IsNot f).ToList().ForEach(Sub(w) w.Close())
+        AddHandler f.Disposed, Sub() watchdog.Dispose()
         f.Show()
+        Return f
+    End Function
+
+    Private Function OpenStudy() As form1
+        Dim f = Open()
+        f.ComboProyect.SelectedIndex = -1
+        Assert.Equal("", f.ComboVideo.Text)
         f.ComboProyect.SelectedIndex = f.ComboProyect.FindStringExact(Study.Name)
         Return f
     End Function
@@ -44,18 +54,14 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Start_ReadsConfigSetsUpChartsAndListsProjects()
-        Using f As New form1
-            f.Show()
+        Using f = Open()
             Assert.Equal({"127.0.0.1,1433", "MindMetriks_App", "mindmetriks"}, {f.servidor, f.BaseDatos, f.Usuario})
             Assert.False(f.Charttest.Enabled)
             Assert.False(f.ChartAlpha.Series("Sec").IsVisibleInLegend)
             Assert.Equal(100.0, f.ChartBeta.ChartAreas("ChartArea1").AxisY.Maximum)
-            Assert.True(f.ComboProyect.FindStringExact(Study.Name) >= 0)
-            ' The first project's lists at the start are those that choosing it again gives.
-            Dim atStart As String = f.ComboVideo.Text & "|" & f.ComboName.Items.Count
-            f.ComboProyect.SelectedIndex = -1
-            f.ComboProyect.SelectedIndex = 0
-            Assert.Equal(f.ComboVideo.Text & "|" & f.ComboName.Items.Count, atStart)
+            ' The study's name sorts first, so it is the project chosen at the start.
+            Assert.Equal(Study.Name, f.ComboProyect.Text)
+            Assert.Equal(Study.Video, f.ComboVideo.Text)
         End Using
     End Sub
 

@@ -1,13 +1,14 @@
 ''' <summary>
-''' A small study in the stand-in database, made for these tests under a unique project name: a male
-''' participant (30) with 90 seconds of readings, Attention 20 + second mod 10, and a female one (40)
-''' with 40 seconds, Attention 60 + second mod 10; Meditation is 100 - Attention. Its VIDEO_METRIKS row
-''' points at a 120-second WAV. config.ini sits where form1 reads it (Application.StartupPath).
+''' A small study in the stand-in database, made for these tests under a unique project name that
+''' sorts first: a male participant (30) with 90 seconds of readings, Attention 20 + second mod 10, and
+''' a female one (40) with 40 seconds, Attention 60 + second mod 10; Meditation is 100 - Attention. Its
+''' VIDEO_METRIKS row points at a 120-second WAV. config.ini sits where form1 reads it
+''' (Application.StartupPath, the test host's folder).
 ''' </summary>
 Public Class StudyProject
     Implements IDisposable
 
-    Public ReadOnly Name As String = "AM_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+    Public ReadOnly Name As String = "!AM_" & Guid.NewGuid().ToString("N").Substring(0, 8)
     Public ReadOnly Male As String = Name & " Mario"
     Public ReadOnly Video As String = Path.Combine(Path.GetTempPath(), Name & ".wav")
     Private ReadOnly ConnectionString As String

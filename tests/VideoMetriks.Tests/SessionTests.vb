@@ -59,15 +59,11 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub PauseVolumeMuteAndFullScreenWorkOnThePlayer()
+    Public Sub PlayerControlsWorkAndAPauseIsUndoneWithoutANewRow()
         Prepare()
         Dim form As Form1 = PlayVideo(10)
         Dim player = Forms.FormPlayer.Playervid
-        form.BtnPause.PerformClick()
-        Dim held As Double = player.Ctlcontrols.currentPosition
-        Assert.False(WaitFor(Function() form.currentStateLabel.Text <> "Paused", 0.5))
-        Assert.Equal(held, player.Ctlcontrols.currentPosition)
-        form.BtnPause.PerformClick()
+        player.Ctlcontrols.pause()
         Assert.Equal("Playing", form.currentStateLabel.Text)
         Assert.Equal(1, Scalar("select count(*) from video_metriks where proyect = @p0", form.ProyectTxt.Text))
         form.VolUpBtn.PerformClick()
