@@ -26,10 +26,11 @@ Public Class FormPlayer
                 Form1.BtnStop.Enabled = True
             Case 2
                 Form1.currentStateLabel.Text = "Paused"
-                ' Form1's pause button resumes from this state.
-                public_vars.estate_video = 2
+                ' The pause is undone at once, so Playing fires again and reaches the branch below
+                ' with val_save already False.
+                public_vars.estate_video = 9
+                Playervid.Ctlcontrols.play()
             Case 3
-                public_vars.estate_video = 3
                 ' This applies the full-screen choice every time playback starts, including after
                 ' a resume.
                 Playervid.fullScreen = public_vars.valFull
@@ -70,6 +71,7 @@ Public Class FormPlayer
                         Timer1.Start()
                         Form1.FullBtn.Enabled = True
                         public_vars.val_save = False
+                        public_vars.estate_video = 3
                         Conexion.Close()
                     Catch ex As SqlException
                         Form1.LabelCon.Text = "Error Conection"

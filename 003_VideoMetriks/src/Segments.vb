@@ -4,9 +4,9 @@ Public Class Segments
     Private a, b As Integer
 
     Private Sub VIDEO_SEGMENTSBindingNavigatorSaveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VIDEO_SEGMENTSBindingNavigatorSaveItem.Click
-        ' Validate and EndEdit push pending textbox edits into the row; without them UpdateAll
-        ' misses the current edit.
-        Me.Validate()
+        ' ValidateChildren and EndEdit push every textbox's pending edit into the row, the values
+        ' that Set and 'Use current video' wrote too; without them UpdateAll misses them.
+        Me.ValidateChildren()
         Me.VIDEO_SEGMENTSBindingSource.EndEdit()
         Me.TableAdapterManager.UpdateAll(Me.DordaTroDataSet)
 

@@ -1,8 +1,8 @@
 Public Class projects
 
     Private Sub VIDEO_METRIKSBindingNavigatorSaveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VIDEO_METRIKSBindingNavigatorSaveItem.Click
-        ' Validate then EndEdit commit the focused field's pending edit, else UpdateAll misses it.
-        Me.Validate()
+        ' ValidateChildren then EndEdit commit every field's pending edit, else UpdateAll misses it.
+        Me.ValidateChildren()
         Me.VIDEO_METRIKSBindingSource.EndEdit()
         Me.TableAdapterManager.UpdateAll(Me.DordaTroDataSet1)
 

@@ -12,11 +12,13 @@ Public Class DataTests
         Dim name As String = "s" & Guid.NewGuid.ToString("N").Substring(0, 12)
         marks.BindingNavigatorAddNewItem.PerformClick()
         marks.Name_segmentTextBox.Text = name
+        marks.PlayerPrev.Ctlcontrols.currentPosition = 3.7
         marks.btnSetIni.PerformClick()
+        Assert.Equal("3", marks.Ini_secTextBox.Text)
         marks.Fin_secTextBox.Text = "7"
         marks.Button2.PerformClick()
         marks.VIDEO_SEGMENTSBindingNavigatorSaveItem.PerformClick()
-        Assert.Equal(Path.GetFileName(video), Scalar("select video_segment from dbo.VIDEO_SEGMENTS where name_segment = @p0 and ini_sec = 0 and fin_sec = 7", name))
+        Assert.Equal(form.VideoFileTxt.Text, Scalar("select video_segment from dbo.VIDEO_SEGMENTS where name_segment = @p0 and ini_sec = 3 and fin_sec = 7", name))
         marks.Fin_secTextBox.Text = "9"
         marks.VIDEO_SEGMENTSBindingNavigatorSaveItem.PerformClick()
         Assert.Equal(9, Scalar("select fin_sec from dbo.VIDEO_SEGMENTS where name_segment = @p0", name))

@@ -42,10 +42,17 @@ Public Class Form1Tests
     <Fact>
     Public Sub ExitClosesTheProgram()
         Prepare()
-        Dim form As Form1 = Forms.Form1
-        form.Show()
-        form.ExitBtn.PerformClick()
-        Assert.True(WaitFor(Function() Not form.Visible))
+        ' As in the program, Form1 runs as the main form of a message loop, which Exit ends. On a
+        ' thread of its own, Exit's quit message reaches no other test's loop.
+        Dim form As Form1 = Nothing
+        Dim run As New Threading.Thread(Sub()
+                                            form = Forms.Form1
+                                            AddHandler form.Shown, Sub() form.ExitBtn.PerformClick()
+                                            Application.Run(form)
+                                        End Sub) With {.IsBackground = True}
+        run.Start()
+        Assert.True(run.Join(10000))
+        Assert.True(form.IsDisposed)
     End Sub
 
 End Class

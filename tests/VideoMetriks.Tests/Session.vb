@@ -37,7 +37,8 @@ Module Session
             form.opd.FileName = video
             Dismissing(Sub() form.BtnOpen.PerformClick())
         End If
-        form.ProyectTxt.Focus()
+        ' Entering the project list is what loads it.
+        GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
         form.ProyectTxt.Text = project
         form.CompanyTxt.Text = "company"
         form.ReferenceTxt.Text = "reference"
