@@ -5,9 +5,11 @@ set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 export DISPLAY="${DISPLAY:-:99}"
-if [ ! -e "/tmp/.X11-unix/X${DISPLAY#:}" ]; then
-  Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/tmp/xvfb.log 2>&1 &
-  sleep 2
+n="${DISPLAY#:}"
+if ! pgrep -f "Xvfb :$n " >/dev/null; then
+  rm -f "/tmp/.X$n-lock" "/tmp/.X11-unix/X$n"
+  setsid nohup Xvfb ":$n" -screen 0 1280x1024x24 >/tmp/xvfb.log 2>&1 < /dev/null &
+  for _ in $(seq 30); do [ -e "/tmp/.X11-unix/X$n" ] && break; sleep 0.5; done
 fi
 dotnet build MindMetriks.sln || exit 1
 bash stubs/start-services.sh || exit 1
