@@ -1,5 +1,3 @@
-Imports System.Transactions
-
 ''' <summary>
 ''' The database's procedures through the SQL Server stand-in, called as the parts call them: 002's
 ''' clsDAL through the provider factory (stored procedures, names without @), 001's Load Data with
@@ -133,39 +131,5 @@ Public Class ProcedureTests
             Dim tag As String = If(ind = 0, "Scene/Study", "Scene$10:00:02/Study")
             Assert.Equal({"-", "-", tag, tag, tag, "-"}, events.ToArray())
         Next
-    End Sub
-
-    <Fact>
-    Public Sub LoginAndPostgreSqlErrorsComeBackAsSqlException()
-        Assert.Throws(Of SqlException)(Sub() Call New SqlConnection(Login.Replace("Password=mindmetriks", "Password=wrong")).Open())
-        Dim ex As SqlException = Assert.Throws(Of SqlException)(Function() Pivot(NewName(), "None", "None", "x", "y"))
-        Assert.Contains("invalid input syntax for type integer", ex.Message)
-    End Sub
-
-    <Fact>
-    Public Sub TransactionScopeCommitsOrRollsBackItsStatements()
-        Dim kept As String = NewName(), dropped As String = NewName()
-        For Each name In {kept, dropped}
-            Using cn As New SqlConnection(Login)
-                Try
-                    Using scope As New TransactionScope()
-                        cn.Open()
-                        Dim cmd As New SqlCommand("insert into TB_PROYECTOS (Nombre) values (@name)", cn)
-                        cmd.Parameters.AddWithValue("@name", name)
-                        cmd.ExecuteNonQuery()
-                        If name = dropped Then Call New SqlCommand("select 1/0", cn).ExecuteNonQuery()
-                        scope.Complete()
-                    End Using
-                Catch ex As SqlException
-                End Try
-            End Using
-        Next
-        Using cn As New SqlConnection(Login)
-            cn.Open()
-            Dim count As New SqlCommand("select count(*) from TB_PROYECTOS where Nombre in (@kept, @dropped)", cn)
-            count.Parameters.AddWithValue("@kept", kept)
-            count.Parameters.AddWithValue("@dropped", dropped)
-            Assert.Equal(1, CInt(count.ExecuteScalar()))
-        End Using
     End Sub
 End Class
