@@ -252,7 +252,8 @@ Public Class TdsSession
             If restore.Success Then
                 ' The batch of 002's fncRestore: the data SSP_BACKUP wrote goes back into the database named.
                 Using conn As NpgsqlConnection = Connect(restore.Groups(1).Value.Replace("]]", "]"))
-                    Using cmd As New NpgsqlCommand("call dbo.restore_backup('" & restore.Groups(2).Value & "')", conn)
+                    Using cmd As New NpgsqlCommand("call dbo.restore_backup(@file)", conn)
+                        cmd.Parameters.AddWithValue("file", restore.Groups(2).Value.Replace("''", "'"))
                         cmd.ExecuteNonQuery()
                     End Using
                 End Using
