@@ -32,7 +32,6 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; then
   (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null || { cat /tmp/sqlserver-standin.log; exit 1; }
 fi
 
-# ---- The lead adds the start of 002's licence stand-in below. ----
 # 002's licence stand-in (port in its App.config): a SOAP endpoint that refuses every licence.
 if ! (exec 3<>/dev/tcp/127.0.0.1/8088) 2>/dev/null; then
   licence=stubs/LicenceService/bin/Debug/net48/LicenceService.exe

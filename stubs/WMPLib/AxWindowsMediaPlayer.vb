@@ -2,7 +2,8 @@
 ' control is a COM ActiveX object, and there is no COM here. This one decodes nothing: it plays on
 ' a clock, raises PlayStateChange and PositionChange with the player's state numbers (1 stopped,
 ' 2 paused, 3 playing, 8 media ended, 9 transitioning, 10 ready) and draws the file name and the
-' position in its client area.
+' position in its client area. A click plays or pauses, as the real control's own buttons do, unless
+' uiMode is "none" or Ctlenabled is False.
 
 Namespace AxWMPLib
 
@@ -200,6 +201,12 @@ Namespace AxWMPLib
                 SetState(8)
             End If
             Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            MyBase.OnClick(e)
+            If uiMode = "none" OrElse Not Ctlenabled Then Return
+            If state = 3 Then pause() Else play()
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
