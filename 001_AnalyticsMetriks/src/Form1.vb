@@ -445,7 +445,7 @@ Public Class form1
             ChartBeta.Series("Beta2").LegendText = "Beta2: " & ChartBeta.Series("Beta2").Points(pos).YValues(0).ToString
 
             ChartGamma.Series("Gamma1").LegendText = "Gamma1: " & ChartGamma.Series("Gamma1").Points(pos).YValues(0).ToString
-            ChartGamma.Series("Gamma2").LegendText = "Gamma: " & ChartGamma.Series("Gamma2").Points(pos).YValues(0).ToString
+            ChartGamma.Series("Gamma2").LegendText = "Gamma2: " & ChartGamma.Series("Gamma2").Points(pos).YValues(0).ToString
 
             ChartThetaDelta.Series("Theta").LegendText = "Theta: " & ChartThetaDelta.Series("Theta").Points(pos).YValues(0).ToString
             ChartThetaDelta.Series("Delta").LegendText = "Delta: " & ChartThetaDelta.Series("Delta").Points(pos).YValues(0).ToString

@@ -98,6 +98,8 @@ Public Class EntLibWrapper
                 dbread = CType(db.ExecuteReader(dbCommand), SqlDataReader)
             Case enumProviderFactory.Odbc
                 dbread = CType(db.ExecuteReader(dbCommand), OdbcDataReader)
+            Case enumProviderFactory.Oracle
+                dbread = CType(db.ExecuteReader(dbCommand), OracleClient.OracleDataReader)
         End Select
         Return dbread
     End Function
@@ -151,15 +153,19 @@ Public Class EntLibWrapper
                 dbConn.Open()
                 dbCommand = New SqlCommand(sql, CType(dbConn, System.Data.SqlClient.SqlConnection))
                 cmdIdentity = New SqlCommand
-                ' SCOPE_IDENTITY limits the value to this batch's scope, so identities generated
-                ' by triggers are not returned. The OLE DB branch uses @@IDENTITY instead.
-                cmdIdentity.CommandText = "SELECT SCOPE_IDENTITY() AS [SCOPE_IDENTITY]"
+                ' The identity query is a batch of its own, where SCOPE_IDENTITY is always NULL;
+                ' @@IDENTITY is the connection's last identity, as in the OLE DB branch.
+                cmdIdentity.CommandText = "SELECT @@IDENTITY"
                 cmdIdentity.Connection = dbConn
             ' ODBC has no identity query, so Identity is set to 0 after a successful statement.
             Case enumProviderFactory.Odbc
                 dbConn = New OdbcConnection(conString)
                 dbConn.Open()
                 dbCommand = New OdbcCommand(sql, CType(dbConn, OdbcConnection))
+            Case enumProviderFactory.Oracle
+                dbConn = New OracleClient.OracleConnection(conString)
+                dbConn.Open()
+                dbCommand = New OracleClient.OracleCommand(sql, CType(dbConn, OracleClient.OracleConnection))
         End Select
 
         ' note: we are now leaving out the getDbCommandParameters (which appear in the ent lib version of DoActionQuery)
@@ -171,8 +177,10 @@ Public Class EntLibWrapper
             dbRowsAffected = dbCommand.ExecuteNonQuery()
             Select Case dbProvider
                 Case enumProviderFactory.OleDb, enumProviderFactory.Sql
-                    'we get the return value directly from the connection itself
-                    dbIdentity = CInt(cmdIdentity.ExecuteScalar().ToString)
+                    'we get the return value directly from the connection itself; NULL, as after a
+                    'statement that inserts no row, gives 0
+                    Dim lastIdentity As Object = cmdIdentity.ExecuteScalar()
+                    dbIdentity = If(IsDBNull(lastIdentity), 0, CInt(lastIdentity))
                 Case enumProviderFactory.Odbc, enumProviderFactory.Oracle
                     dbIdentity = 0
             End Select

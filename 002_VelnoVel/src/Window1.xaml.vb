@@ -188,6 +188,7 @@ Partial Public Class Window1
                             Dim MyS As New System.IO.Ports.SerialPort
                             MyS.PortName = cboPort1.SelectedItem.ToString.Split("|".ToCharArray())(1).Trim
                             MyS.Close()
+                            RemoveHandler _thinkGearWrapper1.ThinkGearChanged, AddressOf _thinkGearWrapper_ThinkGearChanged1
                             MessageBox.Show("Could not connect to headset, Please turn off, and turn on and try again", "DordaTro - NeuroStore", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                         Else
                             Conectar1.Content = "Disconnect"
@@ -207,6 +208,7 @@ Partial Public Class Window1
                             End If
                         End If
                     Else
+                        RemoveHandler _thinkGearWrapper1.ThinkGearChanged, AddressOf _thinkGearWrapper_ThinkGearChanged1
                         MessageBox.Show("Could not connect because not find the COMM Port, Please remove and add the Device", "DordaTro - NeuroStore", MessageBoxButton.OK, MessageBoxImage.Error)
                     End If
                 Case "Disconnect"
@@ -483,7 +485,7 @@ Partial Public Class Window1
                 MsgBox("Some fields are in blank, fill and retry !!!!", MsgBoxStyle.Critical)
             End If
         Catch exp As Exception
-            cls.fncdelinout()
+            If cls IsNot Nothing Then cls.fncdelinout()
             MsgBox(exp.Message)
         End Try
     End Sub
@@ -700,7 +702,7 @@ Partial Public Class Window1
                                             Select Case headers(i)
                                                 Case "?RecordingDate"
                                                     ColRecordingDate = i
-                                                Case "RecordingDate "
+                                                Case "RecordingDate ", "RecordingDate"
                                                     ColRecordingDate = i
                                                 Case "LocalTimeStamp"
                                                     ColLocalTimeStamp = i
@@ -731,11 +733,9 @@ Partial Public Class Window1
                                             ' latest "In" row.
                                             If csvFields(ColStudioEvent) = "In" Then
                                                 VarAuxiliar = csvFields(ColStudioEventData) & "$" & csvFields(ColLocalTimeStamp)
-                                                ' And does not short-circuit, so Substring(2, 1)
-                                                ' runs even when the first test fails. A
-                                                ' StudioEventData of fewer than three characters
-                                                ' throws there and ends the import in the Catch.
-                                                If IsNumeric(Microsoft.VisualBasic.Left(csvFields(ColStudioEventData), 2)) And csvFields(ColStudioEventData).Substring(2, 1).ToString = ":" Then 'Or LLEVA DOS PUNTOS
+                                                ' AndAlso runs Substring(2, 1) only when the first
+                                                ' two characters are a number.
+                                                If IsNumeric(Microsoft.VisualBasic.Left(csvFields(ColStudioEventData), 2)) AndAlso csvFields(ColStudioEventData).Substring(2, 1).ToString = ":" Then 'Or LLEVA DOS PUNTOS
                                                     ' Duration is the absolute gap between the row's
                                                     ' local time and the time written in
                                                     ' StudioEventData. For example, 10:15:30 and
@@ -772,13 +772,13 @@ Partial Public Class Window1
                                                 End If
 
                                                 ' Each In or Out row is stamped with its
-                                                ' LocalTimeStamp minus duration. For example, if
-                                                ' LocalTimeStamp is 10:15:30 and duration is
-                                                ' 00:00:30, timeOffset is 10:15:00, and that time is
-                                                ' joined to RecordingDate. The subtraction is always
-                                                ' done, whichever time was later; valope only
-                                                ' records the direction.
+                                                ' LocalTimeStamp moved by duration towards the
+                                                ' event-data time. For example, if LocalTimeStamp is
+                                                ' 10:15:30 and duration is 00:00:30, timeOffset is
+                                                ' 10:15:00, or 10:16:00 when valope is True, and that
+                                                ' time is joined to RecordingDate.
                                                 timeOffset = TimeValue(csvFields(ColLocalTimeStamp)) - TimeValue(duration)
+                                                If valope Then timeOffset = TimeValue(csvFields(ColLocalTimeStamp)).TimeOfDay + TimeValue(duration).TimeOfDay
                                                 ' The fifth argument here is the project name
                                                 ' column, where the Tobii import passes the test
                                                 ' name. VarAuxiliar ("event data$local time", or
@@ -807,7 +807,7 @@ Partial Public Class Window1
                 MsgBox("Some fields are in blank, fill and retry !!!!", MsgBoxStyle.Critical)
             End If
         Catch exp As Exception
-            cls.fncdelinout()
+            If cls IsNot Nothing Then cls.fncdelinout()
             MsgBox(exp.Message)
         End Try
     End Sub

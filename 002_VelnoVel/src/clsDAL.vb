@@ -172,6 +172,7 @@ Public Class clsDAL
             db.AddInParameter(cm, "NOMBRE", DbType.String, NombreProyecto)
             db.ExecuteNonQuery(cm)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -168,6 +168,7 @@ Partial Public Class frmSettings
                 If cls.fncRestore(CStr(Configuraciones.GetValue("DBName", Type.GetType("System.String"))), archivo) Then
                     MsgBox("Database Restored successful...", MsgBoxStyle.Information)
                 End If
+                cls.fncCloseConnection()
             End If
         End If
     End Sub
@@ -239,10 +240,16 @@ Partial Public Class frmSettings
             archivo = dlg.FileName
             If archivo <> "" Then
                 cls = New clsDAL(CStr(Configuraciones.GetValue("DBServer", Type.GetType("System.String"))), CStr(Configuraciones.GetValue("DBName", Type.GetType("System.String"))), CStr(Configuraciones.GetValue("DBUser", Type.GetType("System.String"))), CStr(Configuraciones.GetValue("DBPassword", Type.GetType("System.String"))))
-                clsDAL.clsMsg = cls.ExecuteSQLFile(archivo, 10)
-                If Not clsDAL.clsMsg.bolValido Then Throw New Exception(clsDAL.clsMsg.strMensaje)
+                Try
+                    clsDAL.clsMsg = cls.ExecuteSQLFile(archivo, 10)
+                    If Not clsDAL.clsMsg.bolValido Then Throw New Exception(clsDAL.clsMsg.strMensaje)
 
-                MsgBox("File executed successful...", MsgBoxStyle.Information)
+                    MsgBox("File executed successful...", MsgBoxStyle.Information)
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
+                Finally
+                    cls.fncCloseConnection()
+                End Try
             End If
         End If
     End Sub

@@ -66,7 +66,7 @@ Partial Class Form1
         '
         'opd
         '
-        Me.opd.DefaultExt = "*.wmv"
+        Me.opd.DefaultExt = "wmv"
         Me.opd.Filter = "All Media formats|*.wmv;*.avi;*.mpeg;*.mpg;*.mp3;*.wav|Video wmv|*.wmv|Video avi|*" &
     ".avi|Video mpeg|*.mpeg|Video mpg|*.mpg|Audio formats|*.mp3;*.wav"
         '

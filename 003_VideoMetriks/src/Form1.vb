@@ -183,7 +183,7 @@ Public Class Form1
 
         Try
             opd.InitialDirectory = "c:\"
-            opd.ShowDialog()
+            If opd.ShowDialog() <> DialogResult.OK Then Exit Sub
 
             ' Both players get the file but are left stopped, so playback waits for BtnPlay.
             FormPlayer.Playervid.URL = opd.FileName
@@ -275,6 +275,7 @@ Public Class Form1
             objReader = New StreamReader(ruta)
         Catch objException As Exception
             MsgBox(objException.Message, MsgBoxStyle.Critical)
+            Exit Sub
         End Try
         Dim linea As String
         linea = ""
@@ -356,8 +357,10 @@ Public Class Form1
 
     Private Sub ProyectTxt_Focus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProyectTxt.GotFocus
         ' The leading '' row gives the list an empty first choice, which BtnPlay_Click rejects as
-        ' a missing project. The list is reloaded on every focus.
+        ' a missing project. The list is reloaded on every focus, keeping the chosen project.
+        Dim chosen As String = ProyectTxt.Text
         cargar_Combo(ProyectTxt, "select '' as idproyecto union all  select idproyecto as idproyecto from dbo.TB_EEG group by idproyecto order by idproyecto")
+        ProyectTxt.Text = chosen
     End Sub
 
     Public Sub grabarAudio()
@@ -612,7 +615,7 @@ Public Class Form1
             MessageBox.Show("Error Message: " & vbLf & vbLf & ex.Message)
             ' Undoes the lock-out made at the top of this method so that another attempt can be
             ' made.
-            capture.Stop()
+            StopCapturing(capture)
             BtnPlay.Enabled = True
             BtnStop.Enabled = False
             WebCam.cboDevices.Enabled = True

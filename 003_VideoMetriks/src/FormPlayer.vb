@@ -55,18 +55,17 @@ Public Class FormPlayer
                         cmd.Parameters.AddWithValue("@reference", "" & public_vars.ReferenceBd)
                         cmd.Parameters.AddWithValue("@video_ruta", "" & public_vars.videoRuta)
                         Dim count As Integer = cmd.ExecuteNonQuery
-                        Dim cmdo As New SqlCommand("Select SCOPE_IDENTITY()", Conexion)
+                        Dim cmdo As New SqlCommand("Select @@IDENTITY", Conexion)
                         Dim id As String = cmdo.ExecuteScalar
                         ' fingrabacion needs this id to find the row whose fec_fin it updates.
                         public_vars.LastId = id
 
                         Form1.BtnPlay.Enabled = False
                         Form1.BtnOpen.Enabled = False
-                        ' CInt rounds the duration to whole seconds, and only the Minutes and
-                        ' Seconds parts are shown, so 125.6 s becomes 126 s and shows "02:06",
-                        ' while 3725 s shows "02:05".
+                        ' CInt rounds the duration to whole seconds, shown as minutes and seconds,
+                        ' so 125.6 s becomes 126 s and shows "02:06", and 3725 s shows "62:05".
                         Dim ts As New TimeSpan(0, 0, CInt(Playervid.currentMedia.duration))
-                        Form1.LabelTotal.Text = Format(ts.Minutes, "00") + ":" + Format(ts.Seconds, "00")
+                        Form1.LabelTotal.Text = Format(Int(ts.TotalMinutes), "00") + ":" + Format(ts.Seconds, "00")
                         Timer1.Enabled = True
                         Timer1.Start()
                         Form1.FullBtn.Enabled = True
@@ -116,7 +115,7 @@ Public Class FormPlayer
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim ts As New TimeSpan(0, 0, CInt(Playervid.Ctlcontrols.currentPosition))
-        Form1.LabelTime.Text = Format(ts.Minutes, "00") + ":" + Format(ts.Seconds, "00")
+        Form1.LabelTime.Text = Format(Int(ts.TotalMinutes), "00") + ":" + Format(ts.Seconds, "00")
         ' Each tick replaces the total length shown at start with "-", so the length is visible
         ' only until the first tick.
         Form1.LabelTotal.Text = "-"

@@ -4,14 +4,19 @@ Public Module TSql
     Private Const Options As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
     Public ReadOnly Restore As New Regex("RESTORE\s+DATABASE\s+\[((?:[^\]]|\]\])*)\]\s+FROM\s+DISK\s*=\s*N?'((?:[^']|'')*)'", Options)
     Private ReadOnly NowToSecond As New Regex("convert\s*\(\s*datetime\s*,\s*\(\s*convert\s*\(\s*varchar\s*,\s*getdate\s*\(\s*\)\s*,\s*120\s*\)\s*\+\s*'\.000'\s*\)\s*\)", Options)
-    Private ReadOnly Identity As New Regex("@@IDENTITY|SCOPE_IDENTITY\s*\(\s*\)", Options)
+    Private ReadOnly Identity As New Regex("@@IDENTITY", Options)
+    Private ReadOnly ScopeIdentity As New Regex("SCOPE_IDENTITY\s*\(\s*\)", Options)
+    Private ReadOnly Insert As New Regex("\binsert\b", Options)
     Private ReadOnly Top As New Regex("\bselect\s+top\s*\(?\s*(\d+)\s*\)?", Options)
     Private ReadOnly Exec As New Regex("^\s*exec(?:ute)?\s+([\w.\[\]""]+)(.*?)[\s;]*$", Options)
     Private ReadOnly NamedArgument As New Regex("^\s*@(\w+)\s*=\s*(.*?)\s*$", Options)
 
     Public Function Rewrite(sql As String, isFunction As Func(Of String, Boolean)) As String
         sql = NowToSecond.Replace(sql, "date_trunc('second', localtimestamp)")
-        sql = Identity.Replace(sql, "lastval()")
+        ' @@IDENTITY is the session's last identity; SCOPE_IDENTITY() only the batch's own, so NULL in a
+        ' batch without an insert. Both are NULL before any, as in SQL Server.
+        sql = Identity.Replace(sql, "pg_temp.last_identity()")
+        sql = ScopeIdentity.Replace(sql, If(Insert.IsMatch(sql), "pg_temp.last_identity()", "null::numeric"))
         Dim topMatch As Match = Top.Match(sql)
         If topMatch.Success Then
             sql = Top.Replace(sql, "select ", 1).TrimEnd(" "c, ";"c, vbCr, vbLf, vbTab) & " limit " & topMatch.Groups(1).Value

@@ -164,6 +164,10 @@ Public Class TdsSession
             .Database = If(database = "" OrElse database.ToLower() = "master", "postgres", database), .CommandTimeout = 0}
         Dim conn As New NpgsqlConnection(cs.ConnectionString)
         conn.Open()
+        Using cmd As New NpgsqlCommand("create or replace function pg_temp.last_identity() returns numeric language plpgsql as " &
+            "$$ begin return lastval(); exception when object_not_in_prerequisite_state then return null; end $$", conn)
+            cmd.ExecuteNonQuery()
+        End Using
         Return conn
     End Function
 

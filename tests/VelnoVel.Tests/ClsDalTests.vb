@@ -124,4 +124,14 @@ Public Class ClsDalTests
         IO.File.Delete(file)
     End Sub
 
+    <Fact>
+    Public Sub ActionQueryReportsSuccessAndTheNewIdentity()
+        Dim cls = NewParticipant()
+        Dim wrapper As New EntLibWrapper("Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=" & Login & ";Password=" & Login, EntLibWrapper.enumProviderFactory.Sql)
+
+        Assert.Equal("Success", wrapper.DoActionQuery("update TB_USUARIOS set edad = 1 where IdUsuario = 'no one'"))
+        Assert.Equal("Success", wrapper.DoActionQuery("insert into VIDEO_SEGMENTS (name_segment) values ('" & clsDAL.Usuario.ID & "')"))
+        Assert.Equal({clsDAL.Usuario.ID}, Query("select name_segment from VIDEO_SEGMENTS where Id_segment = " & wrapper.Identity))
+    End Sub
+
 End Class

@@ -1,4 +1,4 @@
-''' <summary>Form1's start, its checks before Play, and Exit.</summary>
+''' <summary>Form1's start, its checks before Play, the session fields it keeps, and Exit.</summary>
 Public Class Form1Tests
 
     <Fact>
@@ -37,6 +37,20 @@ Public Class Form1Tests
         Assert.Contains("The field 'Company' is required", Dismissing(Sub() form.BtnPlay.PerformClick()))
         Assert.False(form.Timer1.Enabled)
         Assert.False(Forms.FormPlayer.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheOpenDialogOrReturningToTheProjectListKeepsTheSession()
+        Prepare()
+        Dim video As String = NewVideo(2)
+        Dim form As Form1 = StartForm1(video)
+        Dismissing(Sub() form.BtnOpen.PerformClick())
+        Assert.Equal(video, Forms.FormPlayer.Playervid.URL)
+        Assert.Equal("company", form.CompanyTxt.Text)
+
+        Dim project As String = form.ProyectTxt.Text
+        GetType(Control).GetMethod("OnGotFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
+        Assert.Equal(project, form.ProyectTxt.Text)
     End Sub
 
     <Fact>

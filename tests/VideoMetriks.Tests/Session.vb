@@ -35,7 +35,7 @@ Module Session
         form.Show()
         If video IsNot Nothing Then
             form.opd.FileName = video
-            Dismissing(Sub() form.BtnOpen.PerformClick())
+            Dismissing(Sub() form.BtnOpen.PerformClick(), accept:=True)
         End If
         ' Entering the project list is what loads it.
         GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
@@ -67,8 +67,8 @@ Module Session
         Return True
     End Function
 
-    ''' <summary>Runs the action, closing each dialog that it opens; returns the dialogs' texts.</summary>
-    Public Function Dismissing(ByVal action As Action) As String
+    ''' <summary>Runs the action, closing or accepting each dialog that it opens; returns the dialogs' texts.</summary>
+    Public Function Dismissing(ByVal action As Action, Optional ByVal accept As Boolean = False) As String
         Dim texts As String = ""
         Dim closer As New Timer With {.Interval = 300}
         AddHandler closer.Tick, Sub()
@@ -76,7 +76,7 @@ Module Session
                                         For Each field As FieldInfo In f.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
                                             If field.FieldType Is GetType(String) Then texts &= field.GetValue(f) & vbLf
                                         Next
-                                        f.Close()
+                                        If accept Then f.AcceptButton.PerformClick() Else f.Close()
                                     Next
                                 End Sub
         closer.Start()

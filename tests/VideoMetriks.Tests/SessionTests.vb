@@ -117,6 +117,13 @@ Public Class SessionTests
         Assert.True(File.Exists(public_vars.videoRuta.Replace("\", "/")))
         Assert.True(CDate(Row("fec_fin")) > CDate(Row("fec_ini")))
         Assert.True(Forms.WebCam.cboDevices.Enabled)
+
+        ' With no capture object, Play says so and leaves Play for another try.
+        Forms.WebCam.capture = Nothing
+        StartForm1()
+        Assert.Contains("Error Message", Dismissing(Sub() form.BtnPlay.PerformClick()))
+        Assert.True(form.BtnPlay.Enabled)
+        Assert.False(form.BtnStop.Enabled)
     End Sub
 
 End Class
