@@ -634,7 +634,7 @@ Partial Public Class Window1
     Private Sub btnImportGafas_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnImportGafas.Click
         ''Pasaje del S4 ANT de excel a tsv
         ''?RecordingDate RecordingDate LocalTimeStamp ParticipantName RecordingTimestamp StudioEvent StudioEventData ExternalEventIndex StudioTestName StudioProjectName
-        Dim duration As String
+        Dim duration As String = "00:00:00"
         Dim timeOffset As TimeSpan
         Try
 
@@ -742,7 +742,7 @@ Partial Public Class Window1
                                                     ' 10:15:00 give "00:00:30" with valope False, and
                                                     ' the reverse order gives the same duration with
                                                     ' valope True. Equal times match neither branch, so
-                                                    ' the previous duration is kept.
+                                                    ' the previous duration, at first 00:00:00, is kept.
                                                     If TimeValue(csvFields(ColLocalTimeStamp)) > TimeValue(csvFields(ColStudioEventData)) Then
                                                         duration = (TimeValue(csvFields(ColLocalTimeStamp)) - TimeValue(csvFields(ColStudioEventData))).ToString
                                                         valope = False
