@@ -5,6 +5,7 @@ Imports VelnoVel
 Public Class ClsDalTests
 
     Private Const Server As String = "127.0.0.1,1433", Database As String = "MindMetriks_App", Login As String = "mindmetriks"
+    Private Const ConnectionString As String = "Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=" & Login & ";Password=" & Login
 
     Public Sub New()
         ' clsDAL shows a database error in a message box; with no display the box throws, so the
@@ -26,7 +27,7 @@ Public Class ClsDalTests
 
     Private Shared Function Query(ByVal sql As String) As List(Of String)
         Dim rows As New List(Of String)
-        Using cn As New SqlConnection("Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=" & Login & ";Password=" & Login)
+        Using cn As New SqlConnection(ConnectionString)
             cn.Open()
             Dim cm As New SqlCommand(sql, cn)
             cm.Parameters.AddWithValue("@id", clsDAL.Usuario.ID)
@@ -127,7 +128,7 @@ Public Class ClsDalTests
     <Fact>
     Public Sub ActionQueryReportsSuccessAndTheNewIdentity()
         Dim cls = NewParticipant()
-        Dim wrapper As New EntLibWrapper("Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=" & Login & ";Password=" & Login, EntLibWrapper.enumProviderFactory.Sql)
+        Dim wrapper As New EntLibWrapper(ConnectionString, EntLibWrapper.enumProviderFactory.Sql)
 
         Assert.Equal("Success", wrapper.DoActionQuery("update TB_USUARIOS set edad = 1 where IdUsuario = 'no one'"))
         Assert.Equal("Success", wrapper.DoActionQuery("insert into VIDEO_SEGMENTS (name_segment) values ('" & clsDAL.Usuario.ID & "')"))

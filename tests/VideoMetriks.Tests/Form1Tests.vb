@@ -49,7 +49,7 @@ Public Class Form1Tests
         Assert.Equal("company", form.CompanyTxt.Text)
 
         Dim project As String = form.ProyectTxt.Text
-        GetType(Control).GetMethod("OnGotFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
+        EnterProjectList(form)
         Assert.Equal(project, form.ProyectTxt.Text)
     End Sub
 

@@ -37,13 +37,17 @@ Module Session
             form.opd.FileName = video
             Dismissing(Sub() form.BtnOpen.PerformClick(), accept:=True)
         End If
-        ' Entering the project list is what loads it.
-        GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
+        EnterProjectList(form)
         form.ProyectTxt.Text = project
         form.CompanyTxt.Text = "company"
         form.ReferenceTxt.Text = "reference"
         Return form
     End Function
+
+    ''' <summary>Gives the project list the focus, which is what loads it.</summary>
+    Public Sub EnterProjectList(ByVal form As Form1)
+        GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ProyectTxt, {EventArgs.Empty})
+    End Sub
 
     ''' <summary>A silent WAV of the given seconds, for the stand-in player to play.</summary>
     Public Function NewVideo(ByVal seconds As Integer) As String
