@@ -733,9 +733,9 @@ Partial Public Class Window1
                                             ' latest "In" row.
                                             If csvFields(ColStudioEvent) = "In" Then
                                                 VarAuxiliar = csvFields(ColStudioEventData) & "$" & csvFields(ColLocalTimeStamp)
-                                                ' AndAlso runs Substring(2, 1) only when the first
-                                                ' two characters are a number.
-                                                If IsNumeric(Microsoft.VisualBasic.Left(csvFields(ColStudioEventData), 2)) AndAlso csvFields(ColStudioEventData).Substring(2, 1).ToString = ":" Then 'Or LLEVA DOS PUNTOS
+                                                ' Mid gives "" past the end, so event data of one
+                                                ' or two digits, such as "7" or "12", is no time.
+                                                If IsNumeric(Microsoft.VisualBasic.Left(csvFields(ColStudioEventData), 2)) AndAlso Mid(csvFields(ColStudioEventData), 3, 1) = ":" Then 'Or LLEVA DOS PUNTOS
                                                     ' Duration is the absolute gap between the row's
                                                     ' local time and the time written in
                                                     ' StudioEventData. For example, 10:15:30 and
