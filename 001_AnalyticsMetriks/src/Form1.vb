@@ -212,7 +212,7 @@ Public Class form1
     ''' state 3 (Playing). The player controls are enabled in state 10 and disabled in states 0 and
     ''' 11 and in unknown states.
     ''' </summary>
-    Private Sub ocxPlayer_PlayStateChange(ByVal sender As System.Object, _
+    Private Sub Playervid_PlayStateChange(ByVal sender As System.Object, _
     ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) _
     Handles playervid.PlayStateChange
 

@@ -134,7 +134,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FullBtn.Click
+    Private Sub FullBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FullBtn.Click
 
 
         If FormPlayer.Playervid.fullScreen = False Then
@@ -179,7 +179,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub OpenTxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpen.Click
+    Private Sub BtnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpen.Click
 
         Try
             opd.InitialDirectory = "c:\"
@@ -502,7 +502,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdAudio.CheckedChanged, rdAudio.CheckedChanged
+    Private Sub rdAudio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdAudio.CheckedChanged
         ValidarOpcion()
 
     End Sub

@@ -4,16 +4,16 @@ Public Class FormPlayer
 
     Public tiempo As DateTime
 
-    Private Sub FormPlayer2_close(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosed
+    Private Sub FormPlayer_close(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosed
         Playervid.Ctlcontrols.stop()
     End Sub
 
 
-    Private Sub FormPlayer2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormPlayer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Playervid.uiMode = "none" 'Oculta los controles
     End Sub
 
-    Private Sub ocxPlayer_PlayStateChange(ByVal sender As System.Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles Playervid.PlayStateChange
+    Private Sub Playervid_PlayStateChange(ByVal sender As System.Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles Playervid.PlayStateChange
         ' This is taken on every state change, including Buffering and Transitioning.
         tiempo = DateTime.Now   'capturo la hora fecha minutos segundos
         Select Case e.newState

@@ -28,14 +28,14 @@ Public Class Segments
         Video_segmentTextBox.Text = Form1.VideoFileTxt.Text
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub Segments_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' Stores the cursor's offset from the form's corner so dragging keeps that offset. The
         ' form has no border, so this drag is how it is moved.
         a = System.Windows.Forms.Control.MousePosition.X - Me.Location.X
         b = System.Windows.Forms.Control.MousePosition.Y - Me.Location.Y
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub Segments_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
 
             newPoint = System.Windows.Forms.Control.MousePosition
