@@ -214,7 +214,7 @@ Public Class Form1
             CompanyTxt.Focus()
             FormPlayer.Playervid.Ctlcontrols.stop()
         Catch ex As Exception
-            'Step 2: Notify user that an error has occured  
+            'Notify user that an error has occured  
             MessageBox.Show("Error - can't load media", _
                             "Error", MessageBoxButtons.OK, _
                             MessageBoxIcon.Error)
@@ -264,7 +264,6 @@ Public Class Form1
         valFull = True
         Dim ruta As String
         Dim rutaApp As String
-        Dim bval As Boolean = False
 
         rutaApp = Application.StartupPath.ToString
         ruta = rutaApp + "\config.ini"
@@ -437,13 +436,12 @@ Public Class Form1
             cmd.Parameters.AddWithValue("@proyect", If(ProyectBd, ""))
             cmd.Parameters.AddWithValue("@reference", If(ReferenceBd, ""))
             cmd.Parameters.AddWithValue("@video_ruta", If(videoRuta, ""))
-            Dim iResult As Integer = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             ' @@IDENTITY is kept per connection, so this must run on the same open connection
             ' straight after the insert. LastId then picks the row whose fec_fin is set when
             ' recording stops.
             Dim ultimoDatoInsertado As New SqlCommand("Select @@IDENTITY", cn)
-            Dim ultimo As String = ultimoDatoInsertado.ExecuteScalar
-            LastId = ultimo
+            LastId = ultimoDatoInsertado.ExecuteScalar
             BtnPlay.Enabled = False
             BtnOpen.Enabled = False
             Timer2.Enabled = True
@@ -476,7 +474,7 @@ Public Class Form1
             ' LastId comes from the insert made at start, so only that row gets the end time.
             cmd = New SqlCommand("update video_metriks set fec_fin = convert(datetime,(CONVERT(VARCHAR, GETDATE(), 120)+'.000')) where id=@id", cn)
             cmd.Parameters.AddWithValue("@id", If(LastId, ""))
-            Dim iResult As Integer = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             cn.Close()
             currentStateLabel.Text = "Saved"
         Catch ex As SqlException
@@ -687,10 +685,9 @@ Public Class Form1
             cmd.Parameters.AddWithValue("@proyect", If(ProyectBd, ""))
             cmd.Parameters.AddWithValue("@reference", If(ReferenceBd, ""))
             cmd.Parameters.AddWithValue("@video_ruta", If(videoRuta, ""))
-            Dim iResult As Integer = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             Dim ultimoDatoInsertado As New SqlCommand("Select @@IDENTITY", cn)
-            Dim ultimo As String = ultimoDatoInsertado.ExecuteScalar
-            LastId = ultimo
+            LastId = ultimoDatoInsertado.ExecuteScalar
             BtnPlay.Enabled = False
             BtnOpen.Enabled = False
             cn.Close()
@@ -716,7 +713,7 @@ Public Class Form1
             conOk = True
             cmd = New SqlCommand("update video_metriks set fec_fin = convert(datetime,(CONVERT(VARCHAR, GETDATE(), 120)+'.000')) where id=@id", cn)
             cmd.Parameters.AddWithValue("@id", If(LastId, ""))
-            Dim iResult As Integer = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             cn.Close()
             currentStateLabel.Text = "Saved"
             cargar_Combo(ProyectTxt, "select '' as idproyecto union all  select idproyecto as idproyecto from dbo.TB_EEG group by idproyecto order by idproyecto")

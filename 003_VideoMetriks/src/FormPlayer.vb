@@ -39,7 +39,6 @@ Public Class FormPlayer
                 ' Only the first Playing state of a session inserts a row. val_save is cleared
                 ' after a successful insert, so a resume after pause does not add another row.
                 If public_vars.val_save = True Then
-                    Dim fechaa = Format(Now, "yyyy-mm-dd HH:m:ss.fff").ToString
                     Dim Conexion As New SqlConnection("Database=" + public_vars.BaseDatos + ";Data Source=" + public_vars.servidor + ";User Id=" + public_vars.Usuario + ";Password=" + public_vars.passw)
                     Try
                         Conexion.Open()
@@ -54,11 +53,10 @@ Public Class FormPlayer
                         cmd.Parameters.AddWithValue("@proyect", "" & public_vars.ProyectBd)
                         cmd.Parameters.AddWithValue("@reference", "" & public_vars.ReferenceBd)
                         cmd.Parameters.AddWithValue("@video_ruta", "" & public_vars.videoRuta)
-                        Dim count As Integer = cmd.ExecuteNonQuery
+                        cmd.ExecuteNonQuery()
                         Dim cmdo As New SqlCommand("Select @@IDENTITY", Conexion)
-                        Dim id As String = cmdo.ExecuteScalar
                         ' fingrabacion needs this id to find the row whose fec_fin it updates.
-                        public_vars.LastId = id
+                        public_vars.LastId = cmdo.ExecuteScalar
 
                         Form1.BtnPlay.Enabled = False
                         Form1.BtnOpen.Enabled = False
@@ -138,7 +136,7 @@ Public Class FormPlayer
             public_vars.conOk = True
             Dim cmd As New SqlCommand("update video_metriks set fec_fin = convert(datetime,(CONVERT(VARCHAR, GETDATE(), 120)+'.000')) where id=@id", Conexion)
             cmd.Parameters.AddWithValue("@id", "" & public_vars.LastId)
-            Dim count As Integer = cmd.ExecuteNonQuery
+            cmd.ExecuteNonQuery()
             Conexion.Close()
 
         Catch ex As SqlException
