@@ -114,7 +114,7 @@ Partial Public Class Window1
                 ' The arguments are authenticated, remembered, unknown and discoverable-only, so
                 ' only remembered devices are listed.
                 Dim flags As New DiscoveryFlags(False, True, False, False)
-                BackgroundDiscoverAndFill3(flags)
+                BackgroundDiscoverAndFill(flags)
 
                 For Each btinfo In m_devices
                     Dim PuertoCOMM As String = ""
@@ -151,11 +151,8 @@ Partial Public Class Window1
         ' exists.
         ConfigurationManager.RefreshSection("appSettings")
 
-        Dim cfg As New clsConfiguraciones
-        cfg.ConfigType = Convert.ToInt32(ConfigType.ConnectionString)
         EEGData.Clear()
 
-        Dim settings As System.Configuration.AppSettingsReader = New System.Configuration.AppSettingsReader
         Dim appSettings As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
         For i As Integer = 0 To appSettings.Count - 1
             EEGData.Add(appSettings.GetKey(i), appSettings.Item(i))
@@ -552,26 +549,22 @@ Partial Public Class Window1
     Private m_lock As New Object()
     Private Const m_noBluetooth As Boolean = False
 
-    Private Sub BackgroundDiscoverAndFill3(ByVal dummy As Object)
+    Private Sub BackgroundDiscoverAndFill(ByVal flags As Object)
         Dim code As DiscoveryFlags
 
         ' With no flags passed, every discovery option is False.
-        If dummy Is Nothing Then
-            code = code
-        Else
-            code = DirectCast(dummy, DiscoveryFlags)
+        If flags IsNot Nothing Then
+            code = DirectCast(flags, DiscoveryFlags)
         End If
 
         If m_noBluetooth Then
             Beep()
         Else
             Dim cli As New BluetoothClient()
-            Dim t0 As DateTime = DateTime.UtcNow
 
             ' Discovery asks for at most 255 devices. The array is swapped under m_lock, so
             ' readers never see a half-assigned reference.
             Dim devices As BluetoothDeviceInfo() = cli.DiscoverDevices(255, code.m_authenticated, code.m_remembered, code.m_unknown, code.m_discoOnly)
-            Dim t1 As DateTime = DateTime.UtcNow
             SyncLock m_lock
                 m_devices = devices
             End SyncLock

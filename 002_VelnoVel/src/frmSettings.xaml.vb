@@ -12,7 +12,6 @@ Partial Public Class frmSettings
         Dim s As Collections.Specialized.NameValueCollection
 
         Configuration.ConfigurationManager.RefreshSection("appSettings")
-        Dim appReader As New System.Configuration.AppSettingsReader
         s = Configuration.ConfigurationManager.AppSettings
         For count As Integer = 0 To s.Count - 1
             EEGData.Add(s.GetKey(count), s.Item(count))
