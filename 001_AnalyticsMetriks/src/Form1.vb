@@ -300,7 +300,7 @@ Public Class form1
 
     End Sub
 
-    Private Sub me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim leect As Boolean = False
         Dim ruta, Path As String
 
@@ -537,7 +537,7 @@ Public Class form1
     ''' The placeholder is loaded first, so it stays in the name and video lists if the project
     ''' queries below fail. cargar_Combo reports the error and leaves the previous list in place.
     ''' </summary>
-    Private Sub ComboProyect_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboProyect.SelectedValueChanged
+    Private Sub ComboProyect_SelectedValueChanged(sender As Object, e As EventArgs) Handles ComboProyect.SelectedValueChanged
         cargar_Combo(ComboName, "select @valor as less", less)
         cargar_Combo(ComboVideo, "select @valor as less", less)
         Dim proy As String = ComboProyect.Text.ToString()
@@ -553,7 +553,7 @@ Public Class form1
     ''' <summary>
     ''' Column 0 of the clicked row is used as a position in seconds.
     ''' </summary>
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
+    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
         playervid.Ctlcontrols.currentPosition = CDbl(DataGridView1.Item(0, DataGridView1.CurrentCell.RowIndex).Value)
 

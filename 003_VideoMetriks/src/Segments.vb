@@ -12,7 +12,7 @@ Public Class Segments
 
     End Sub
 
-    Private Sub Mark_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Segments_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.VIDEO_SEGMENTSTableAdapter.Fill(Me.DordaTroDataSet.VIDEO_SEGMENTS)
         PlayerPrev.Ctlcontrols.stop()
     End Sub
